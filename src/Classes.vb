@@ -63,3 +63,28 @@ Public Class clsPublishCollection
         End Set
     End Property
 End Class
+
+''' <summary>
+''' Sign-in message sent to the relay as the first text of a connection.
+''' </summary>
+Public Class clsAuth
+    Public org As String = String.Empty
+    Public channel As String = String.Empty
+    Public id As String = String.Empty
+
+    ''' <summary>
+    ''' The same organisation name always gives the same ID.
+    ''' </summary>
+    Public Shared Function GenerateOrgID(org As String) As Guid
+        Using md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
+            Return New Guid(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(If(org, String.Empty))))
+        End Using
+    End Function
+End Class
+
+''' <summary>
+''' One entry of the channel list that the relay sends for an organisation.
+''' </summary>
+Public Class clsChannel
+    Public name As String = String.Empty
+End Class

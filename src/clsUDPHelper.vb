@@ -18,7 +18,7 @@ Public Class clsUDPHelper
 
     Sub StartUDP()
         myUDPListener = New clsUdpListener()
-        myUDPListener.Port = 11111
+        myUDPListener.Port = UDPPort
         myUDPListener.StartListening()
     End Sub
 

@@ -6,7 +6,7 @@ Imports Newtonsoft.Json.Linq
 Public Class clsWebSocketHelper
 
     Private wsClient As RobustWebSocketClient
-    Public sWebSocketURI As String = "ws://relay.example:8765"
+    Public sWebSocketURI As String = My.Settings.WebSocketURI
     Public Organisation As String = String.Empty
     Public Channel As String = String.Empty
     Private sAuthJSON As String = String.Empty

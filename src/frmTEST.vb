@@ -6,7 +6,7 @@ Public Class frmTEST
 
     Private wsClient_1 As RobustWebSocketClient
 
-    Dim sWebSocketURI As String = "ws://203.0.113.10:8765"
+    Dim sWebSocketURI As String = My.Settings.WebSocketURI
     Private sAuthJSON_1 As String = String.Empty
 
     Private clsAuth_1 As New clsAuth
