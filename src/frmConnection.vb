@@ -138,10 +138,9 @@ Public Class frmConnection
 
     ' Here we populate a datalist for debug
     Private Sub PassToDataList(PublishCol As clsPublishCollection)
-        ' A grid holding zero or one row is filled by adding one row per node; any larger grid
-        ' keeps its rows and only has its value cells rewritten by position, so node r must stay
-        ' in row r.
-        If dgvVariables.Rows.Count <= 1 Then
+        ' An empty grid is filled by adding one row per node; a grid that holds rows keeps them
+        ' and only has its value cells rewritten by position, so node r must stay in row r.
+        If dgvVariables.Rows.Count = 0 Then
             PopulateDataList(PublishCol)
         Else
             UpdateDataList(PublishCol)

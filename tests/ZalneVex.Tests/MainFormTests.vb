@@ -6,30 +6,43 @@ Public Class MainFormTests
 
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
+    ''' <summary>
+    ''' Sends the datagram once for each value in place of {value}, to a form whose panel and
+    ''' connection are set as Load would take them from the command line and the dialog, and
+    ''' waits each time until the grid shows that value.
+    ''' </summary>
+    Private Shared Function GridAfter(form As frmConnection, panel As ICustomControl, datagram As String, ParamArray values() As String) As IEnumerable(Of String)
+        form.Show()
+        GetType(frmConnection).GetField("control", Flags).SetValue(form, panel)
+        Dim connector As clsZalneVexConnector = CType(GetType(frmConnection).GetProperty("myZalneVex", Flags).GetValue(form), clsZalneVexConnector)
+        connector.RTD1_UseUDP = True
+        connector.StartConnection()
+        Dim grid = Function() form.dgvVariables.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value) & "=" & CStr(r.Cells(1).Value)).ToList()
+        Try
+            Using sender As New UdpClient()
+                For Each value As String In values
+                    Dim bytes As Byte() = Encoding.UTF8.GetBytes(datagram.Replace("{value}", value))
+                    sender.Send(bytes, bytes.Length, "127.0.0.1", 11111)
+                    Assert.That(Pump.Until(Function() grid().Any(Function(row) row.EndsWith("=" & value))))
+                Next
+            End Using
+        Finally
+            connector.CloseConnection()
+        End Try
+        Return grid()
+    End Function
+
     <Test>
     Public Sub DatagramsFillTheGridAndReachThePanel()
-        ' Load would take the panel and the connection from the command line and the dialog;
-        ' here they are set as Load sets them.
         Using form As New frmConnection(), panel As New ucVMix()
-            form.Show()
-            GetType(frmConnection).GetField("control", Flags).SetValue(form, panel)
-            Dim connector As clsZalneVexConnector = CType(GetType(frmConnection).GetProperty("myZalneVex", Flags).GetValue(form), clsZalneVexConnector)
-            connector.RTD1_UseUDP = True
-            connector.StartConnection()
-            Try
-                Using sender As New UdpClient()
-                    For Each value As String In {"3", "4"}
-                        Dim bytes As Byte() = Encoding.UTF8.GetBytes("{""DllDesc"":""Scoreboard"",""Nodes"":[{""VBLDesc"":""Home"",""VBLValue"":""" & value & """},{""VBLDesc"":""Away"",""VBLValue"":""1""}]}")
-                        sender.Send(bytes, bytes.Length, "127.0.0.1", 11111)
-                        Assert.That(Pump.Until(Function() form.dgvVariables.Rows.Count = 2 AndAlso CStr(form.dgvVariables.Rows(0).Cells(1).Value) = value))
-                    Next
-                End Using
-                Assert.That(form.dgvVariables.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & "=" & r.Cells(1).Value), [Is].EqualTo({"Home=4", "Away=1"}))
-                Assert.That(form.lblDLLSourceDesc.Text, [Is].EqualTo("Scoreboard"))
-                Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({"http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4"}))
-            Finally
-                connector.CloseConnection()
-            End Try
+            Assert.That(GridAfter(form, panel, "{""DllDesc"":""Scoreboard"",""Nodes"":[{""VBLDesc"":""Home"",""VBLValue"":""{value}""},{""VBLDesc"":""Away"",""VBLValue"":""1""}]}", "3", "4"), [Is].EqualTo({"Home=4", "Away=1"}))
+            Assert.That(form.lblDLLSourceDesc.Text, [Is].EqualTo("Scoreboard"))
+            Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({"http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4"}))
+        End Using
+
+        ' A source of one value keeps its one row, which each update rewrites.
+        Using form As New frmConnection(), panel As New ucVMix()
+            Assert.That(GridAfter(form, panel, "{""DllDesc"":""Clock"",""Nodes"":[{""VBLDesc"":""Time"",""VBLValue"":""{value}""}]}", "00:01", "00:02"), [Is].EqualTo({"Time=00:02"}))
         End Using
     End Sub
 
