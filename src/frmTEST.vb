@@ -25,6 +25,9 @@ Public Class frmTEST
         ' completes.
         ConfigureWebSocket1()
 
+        myUDPListener_1 = New clsUdpListener()
+        myUDPListener_1.StartListening()
+
     End Sub
 
 

@@ -80,7 +80,7 @@ Public Class CloudTests
     End Sub
 
     <Test>
-    Public Sub TestFormShowsTheFirstValuePublishedToItsChannel()
+    Public Sub TestFormShowsTheFirstValuePublishedToItsChannelOrSentToTheLocalPort()
         Using form As New frmTEST()
             form.Show()
             Dim publisher As RobustWebSocketClient = SignIn("SAMPLEORG", "macDEV-WIN10.LaunchPadRTD1")
@@ -90,6 +90,18 @@ Public Class CloudTests
                                        Publish(publisher, Scoreboard)
                                        Return Pump.Until(Function() form.lblMessage.Text = "12:34", 0.2)
                                    End Function))
+
+            ' A collection datagram to the local UDP port is shown the same way.
+            Using sender As New Net.Sockets.UdpClient()
+                Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(Scoreboard.Replace("12:34", "by UDP"))
+                sender.Send(bytes, bytes.Length, "127.0.0.1", 11111)
+            End Using
+            Assert.That(Pump.Until(Function() form.lblMessage.Text = "by UDP"))
+
+            ' Closing stops the listener, so the port can be bound again.
+            form.Close()
+            Using again As New Net.Sockets.UdpClient(11111)
+            End Using
         End Using
     End Sub
 
