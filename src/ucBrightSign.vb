@@ -128,7 +128,7 @@ Public Class ucBrightSign : Implements ICustomControl
         End Try
         ' With an empty address UDPSend1 stays Nothing and no messages are ever sent.
         If String.IsNullOrEmpty(dstIP) = False Then
-            frmConnection.ListMessage("Open Local UDP Client ToDataLinq using PORT " & dstPort.ToString & " to IP " & dstIP)
+            frmConnection.ListMessage("Open Local UDP Client To BrightSign using PORT " & dstPort.ToString & " to IP " & dstIP)
             UDPSend1 = New clsUDPTransmit
             UDPSend1.Port = dstPort
             UDPSend1.BroadcastAddress = dstIP
