@@ -138,8 +138,9 @@ Public Class frmConnection
 
     ' Here we populate a datalist for debug
     Private Sub PassToDataList(PublishCol As clsPublishCollection)
-        ' An empty grid is filled by adding one row per node; a grid that holds rows keeps them
-        ' and only has its value cells rewritten by position, so node r must stay in row r.
+        ' An empty grid is filled by adding one row per node; a grid that holds rows keeps them,
+        ' adds one for each further node and has its value cells rewritten by position, so node r
+        ' must stay in row r.
         If dgvVariables.Rows.Count = 0 Then
             PopulateDataList(PublishCol)
         Else
@@ -173,6 +174,8 @@ Public Class frmConnection
             dgvVariables.Invoke(d, New Object() {PublishCol})
         Else
             For r = 0 To (PublishCol.Nodes.Count - 1)
+                ' A node past the last row gets its own row before its value is written.
+                If r >= dgvVariables.Rows.Count Then dgvVariables.Rows.Add(PublishCol.Nodes(r).VBLDesc.ToString, String.Empty)
                 UpdateCellText(r, 1, PublishCol.Nodes(r).VBLValue.ToString())
             Next r
         End If
@@ -185,8 +188,7 @@ Public Class frmConnection
                 dgvVariables.Rows(rowIndex).Cells(columnIndex).Value = newText
             End If
         Else
-            ' Shown on the UI thread for each bad index, so a collection with more nodes than grid
-            ' rows raises one box per extra node.
+            ' Shown on the UI thread for each bad index.
             MessageBox.Show("Invalid row or column index.")
         End If
     End Sub
