@@ -76,9 +76,9 @@ Public Class ucBrightSign : Implements ICustomControl
             For n = 0 To PublishCol.Nodes.Count - 1
                 If boolRepublish = False Then
                     ' Nodes are compared by position, so node n of this collection is matched
-                    ' against node n of the last one sent. Values are trimmed first, so a change
-                    ' in whitespace alone sends nothing.
-                    If clsLastPublished.Nodes(n).VBLValue.Trim <> PublishCol.Nodes(n).VBLValue.Trim Then
+                    ' against node n of the last one sent; a node past its end is sent. Values are
+                    ' trimmed first, so a change in whitespace alone sends nothing.
+                    If n >= clsLastPublished.Nodes.Count OrElse clsLastPublished.Nodes(n).VBLValue.Trim <> PublishCol.Nodes(n).VBLValue.Trim Then
                         ' Each changed node adds "Desc~Value!!", so two changes give a message
                         ' like "A~1!!B~2!!".
                         sMsg = sMsg & PublishCol.Nodes(n).VBLDesc & "~" & PublishCol.Nodes(n).VBLValue.Trim & "!!"

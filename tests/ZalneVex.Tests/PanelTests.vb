@@ -72,6 +72,9 @@ Public Class PanelTests
 
                 panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1 "))
                 Assert.That(ReceiveText(listener), [Is].EqualTo("Home~4!!"))
+
+                panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "2"))
+                Assert.That(ReceiveText(listener), [Is].EqualTo("Period~2!!"))
             End Using
         End Using
     End Sub
