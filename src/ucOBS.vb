@@ -33,10 +33,12 @@ Public Class ucOBS
                 Exit Sub
             End If
 
-            ' A differing node count skips the call without updating the baseline.
+            ' A differing node count writes nothing and only becomes the baseline, as a new source
+            ' does.
             If lastPublish.Nodes.Count = Publish.Nodes.Count Then
 
                 Dim FilesUpdated As Integer = 0
+                Dim WriteFailed As Boolean = False
 
                 For i As Integer = 0 To Publish.Nodes.Count - 1
                     If lastPublish.Nodes.Count > i Then
@@ -48,7 +50,7 @@ Public Class ucOBS
                                 System.IO.File.WriteAllText(OBSFile, Publish.Nodes(i).VBLValue.Trim())
                                 FilesUpdated += 1
                             Catch ex As Exception
-
+                                WriteFailed = True
                             End Try
 
                         End If
@@ -56,10 +58,13 @@ Public Class ucOBS
                 Next
 
                 ' The count includes only writes that succeeded; TimeSpan.ToString shows seven
-                ' fraction digits when they are nonzero, as in 14:05:09.2500000.
+                ' fraction digits when they are nonzero, as in 14:05:09.2500000. A failed write
+                ' keeps the baseline, so the next call writes that file again.
                 SetStatusLabel("Updated " & FilesUpdated & " Files at " & Now.TimeOfDay.ToString())
-                lastPublish = Publish
+                If Not WriteFailed Then lastPublish = Publish
 
+            Else
+                lastPublish = Publish
             End If
 
         End If

@@ -40,6 +40,19 @@ Public Class PanelTests
                 ' Another source only becomes the new baseline.
                 panel.PassData(Collection("Other", desc, "5", "Away", "1"))
                 Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("4"))
+
+                ' So does another node count; the next change is written again.
+                panel.PassData(Collection("Other", desc, "5", "Away", "1", "Period", "1"))
+                panel.PassData(Collection("Other", desc, "6", "Away", "1", "Period", "1"))
+                Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("6"))
+
+                ' A write that fails, here on a folder in the file's place, is made by the next call.
+                IO.File.Delete(file)
+                IO.Directory.CreateDirectory(file)
+                panel.PassData(Collection("Other", desc, "7", "Away", "1", "Period", "1"))
+                IO.Directory.Delete(file)
+                panel.PassData(Collection("Other", desc, "7", "Away", "1", "Period", "1"))
+                Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("7"))
             End Using
         Finally
             IO.File.Delete(file)
