@@ -36,13 +36,13 @@ Public Class ucVMix
                 Dim sValue As String = ""
                 Dim iCount As Integer = 0
                 Dim bChanged As Boolean = False
-                ' This pass only decides whether anything changed. SendMultipleRequests compares
-                ' every node again.
+                ' This pass only decides whether anything changed and counts the changes.
+                ' SendMultipleRequests compares every node again.
                 For i As Integer = 0 To Publish.Nodes.Count - 1
                     If lastPublish.Nodes.Count > i Then
                         If Publish.Nodes(i).VBLValue <> lastPublish.Nodes(i).VBLValue Then
                             bChanged = True
-                            Exit For
+                            iCount += 1
                         End If
                     End If
                 Next
@@ -55,6 +55,9 @@ Public Class ucVMix
 
                 'Set output
                 SetOutputLabel("Updated " & iCount & " Files at " & Now.TimeOfDay.ToString)
+            Else
+                ' A differing node count only becomes the baseline, as a batch from a new source does.
+                lastPublish = Publish
             End If
 
         End If
@@ -136,7 +139,13 @@ Public Class ucVMix
                             'Notify the form
                             AddListItem(sMessage)
 
-                            Await httpObjectClient.GetAsync(sMessage)
+                            ' A request that fails is listed after its URL, and the next node is
+                            ' still checked.
+                            Try
+                                Await httpObjectClient.GetAsync(sMessage)
+                            Catch ex As Exception
+                                AddListItem(ex.Message)
+                            End Try
                         End Using
 
 

@@ -38,7 +38,7 @@ Public Class MainFormTests
         Using form As New frmConnection(), panel As New ucVMix()
             Assert.That(GridAfter(form, panel, Collection("Scoreboard", "Home", "3", "Away", "1"), Collection("Scoreboard", "Home", "4", "Away", "1")), [Is].EqualTo({"Home=4", "Away=1"}))
             Assert.That(form.lblDLLSourceDesc.Text, [Is].EqualTo("Scoreboard"))
-            Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({"http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4"}))
+            Assert.That(panel.lstOutput.Items(0), [Is].EqualTo("http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4"))
         End Using
 
         ' A source of one value keeps its one row, which each update rewrites; a later node gets a row of its own.

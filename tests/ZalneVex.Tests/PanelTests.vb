@@ -115,6 +115,7 @@ Public Class PanelTests
 
     <Test>
     Public Sub VMixSendsSetTextForEachChangedValue()
+        Const Url As String = "http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4%20%26%205"
         Using listener As New HttpListener()
             listener.Prefixes.Add("http://127.0.0.1:8088/")
             listener.Start()
@@ -122,12 +123,19 @@ Public Class PanelTests
 
             Using panel As New ucVMix()
                 panel.PassData(Collection("Scoreboard", "Home", "3", "Away", "1"))
-                panel.PassData(Collection("Scoreboard", "Home", "4 & 5", "Away", "1"))
+                ' Another node count only becomes the baseline.
+                panel.PassData(Collection("Scoreboard", "Home", "3", "Away", "1", "Period", "1"))
+                panel.PassData(Collection("Scoreboard", "Home", "4 & 5", "Away", "1", "Period", "1"))
 
                 Assert.That(Pump.Until(Function() request.IsCompleted))
-                Assert.That(request.Result.Request.RawUrl, [Is].EqualTo("/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4%20%26%205"))
+                Assert.That(request.Result.Request.RawUrl, [Is].EqualTo(Url.Substring(21)))
                 request.Result.Response.Close()
-                Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({"http://127.0.0.1:8088/API/?Function=SetText&Input=-1&SelectedName=Home.Text&Value=4%20%26%205"}))
+                Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({Url}))
+
+                ' A request that cannot be made is listed after its URL.
+                listener.Stop()
+                panel.PassData(Collection("Scoreboard", "Home", "4 & 5", "Away", "2", "Period", "1"))
+                Assert.That(Pump.Until(Function() panel.lstOutput.Items.Cast(Of String)().Any(Function(item) Not item.StartsWith("http://"))))
             End Using
         End Using
     End Sub
