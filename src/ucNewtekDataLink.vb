@@ -38,25 +38,31 @@ Public Class ucNewtekDataLink
     End Sub
 
     Private Sub btnSelectFolder_Click(sender As Object, e As EventArgs) Handles btnSelectFolder.Click
-        ' Clearing the path is what makes SetOutputFolder show the dialog.
+        ' Clearing the path is what makes SetOutputFolder show the dialog; a cancelled dialog
+        ' keeps the folder in use.
+        Dim sPreviousPath As String = sExportFolderPath
         sExportFolderPath = String.Empty
         SetOutputFolder()
+        If String.IsNullOrEmpty(sExportFolderPath) Then sExportFolderPath = sPreviousPath
     End Sub
 
     Private Sub SetOutputFolder()
         If String.IsNullOrEmpty(sExportFolderPath) Then
             Dim dlgDstFolder As New FolderBrowserDialog
             dlgDstFolder.Description = "Select Output Folder"
-            dlgDstFolder.ShowDialog(Me)
-
-            sExportFolderPath = dlgDstFolder.SelectedPath
-            ' Saved so that later runs start from this folder instead of prompting.
-            My.Settings.NewtekTCPath = sExportFolderPath.Trim()
-            My.Settings.Save()
+            If dlgDstFolder.ShowDialog(Me) = DialogResult.OK Then
+                sExportFolderPath = dlgDstFolder.SelectedPath
+                ' Saved so that later runs start from this folder instead of prompting.
+                My.Settings.NewtekTCPath = sExportFolderPath.Trim()
+                My.Settings.Save()
+            End If
         End If
     End Sub
 
     Private Sub WriteOBSFiles(Publish As clsPublishCollection)
+
+        ' With no folder chosen nothing is written.
+        If String.IsNullOrEmpty(sExportFolderPath) Then Exit Sub
 
         If Not Publish Is Nothing AndAlso Not Publish.Nodes Is Nothing AndAlso Publish.Nodes.Count > 0 Then
 
@@ -72,7 +78,7 @@ Public Class ucNewtekDataLink
                 Exit Sub
             End If
 
-            ' A call with a different node count is skipped and leaves the baseline unchanged.
+            ' A call with a different node count writes nothing and only becomes the baseline.
             If lastPublish.Nodes.Count = Publish.Nodes.Count Then
 
                 Dim FileData As String = String.Empty
@@ -92,7 +98,9 @@ Public Class ucNewtekDataLink
                     Try
                         System.IO.File.WriteAllText(OBSFilePath, FileData)
                     Catch ex As Exception
-
+                        ' The baseline stays, so the next call writes the file again.
+                        SetStatusLabel(ex.Message)
+                        Exit Sub
                     End Try
 
                 End If
@@ -103,6 +111,8 @@ Public Class ucNewtekDataLink
                 SetStatusLabel("Updated  Files at " & FormatedTime)
                 lastPublish = Publish
 
+            Else
+                lastPublish = Publish
             End If
 
         End If

@@ -155,6 +155,28 @@ Public Class PanelTests
 
                 panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1"))
                 Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("Home=4" & vbCrLf & "Away=1" & vbCrLf))
+
+                ' Another node count only becomes the baseline; a write that fails, here on a folder
+                ' in the file's place, is made by the next call.
+                panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "1"))
+                IO.File.Delete(file)
+                IO.Directory.CreateDirectory(file)
+                panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "2"))
+                Assert.That(panel.lblOBS_Status.Text, Does.Not.StartWith("Updated"))
+                IO.Directory.Delete(file)
+                panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "2"))
+                Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("Home=4" & vbCrLf & "Away=1" & vbCrLf & "Period=2" & vbCrLf))
+
+                ' Cancelling the folder dialog keeps the folder, in use and saved.
+                Dim canceller As New Timer With {.Interval = 500, .Enabled = True}
+                AddHandler canceller.Tick, Sub()
+                                               canceller.Stop()
+                                               Application.OpenForms.Cast(Of Form)().Last().Close()
+                                           End Sub
+                panel.btnSelectFolder.PerformClick()
+                Assert.That(Settings.NewtekTCPath, [Is].EqualTo(folder))
+                panel.PassData(Collection("Scoreboard", "Home", "5", "Away", "1", "Period", "2"))
+                Assert.That(IO.File.ReadAllText(file), Does.StartWith("Home=5"))
             End Using
         Finally
             IO.Directory.Delete(folder, True)
