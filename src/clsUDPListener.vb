@@ -15,13 +15,14 @@ Public Class clsUdpListener
     Public Sub StartListening()
         Try
             ' Binding happens here, so set Port first. If the port is taken, listening stays False
-            ' and the error goes only to the console.
+            ' and the error goes to the console and on to the caller.
             udpClient = New UdpClient(Port)
             listening = True
             Console.WriteLine($"Listening for UDP data on port {Port}...")
             StartReceiving()
         Catch ex As Exception
             Console.WriteLine($"Error starting listener: {ex.Message}")
+            Throw
         End Try
     End Sub
 

@@ -35,13 +35,13 @@ Public Class clsZalneVexConnector
 
     Private Sub StartUDP_1()
         ' Raised before the start attempt, so this message appears even when the port cannot be
-        ' opened.
+        ' opened; the failure follows it as a message of its own.
         RaiseEvent ErrorsAndMessages("Connection 1 : Use Local UDP Port 11111")
         Try
             UDP1.UDPPort = 11111
             UDP1.StartUDP()
         Catch ex As Exception
-
+            RaiseEvent ErrorsAndMessages("Connection 1 : " & ex.Message)
         End Try
     End Sub
 

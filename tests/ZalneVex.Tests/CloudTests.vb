@@ -100,7 +100,7 @@ Public Class CloudTests
 
             ' Closing stops the listener, so the port can be bound again.
             form.Close()
-            Using again As New Net.Sockets.UdpClient(11111)
+            Using again As Net.Sockets.Socket = Bound(11111)
             End Using
         End Using
     End Sub

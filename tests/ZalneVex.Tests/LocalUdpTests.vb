@@ -54,4 +54,16 @@ Public Class LocalUdpTests
         Assert.That(received.TryTake(got, 500), [Is].False)
     End Sub
 
+    <Test>
+    Public Sub AStartOnAPortThatAnotherProgramHoldsIsReported()
+        connector.CloseConnection()
+        Dim messages As New List(Of String)
+        AddHandler connector.ErrorsAndMessages, Sub(message) messages.Add(message)
+
+        Using taken As Socket = Bound(11111)
+            connector.StartConnection()
+        End Using
+        Assert.That(messages.Count, [Is].EqualTo(2), String.Join("|", messages))
+    End Sub
+
 End Class

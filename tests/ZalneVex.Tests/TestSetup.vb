@@ -52,6 +52,17 @@ Friend Module Pump
         Return True
     End Function
 
+    ''' <summary>
+    ''' A UDP socket bound to port as a program that shares no port binds it, unlike Mono's, which
+    ''' allow another socket on the same port.
+    ''' </summary>
+    Function Bound(port As Integer) As Socket
+        Dim socket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+        socket.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, False)
+        socket.Bind(New Net.IPEndPoint(Net.IPAddress.Any, port))
+        Return socket
+    End Function
+
     Function Collection(source As String, ParamArray descAndValue() As String) As clsPublishCollection
         Dim result As New clsPublishCollection With {.DllDesc = source}
         For i As Integer = 0 To descAndValue.Length - 1 Step 2
