@@ -197,6 +197,8 @@ Public Class clsWebSocketHelper
         Catch ex As Exception
         End Try
         AuthSuccess = False
+        ' Cleared so that the next ConfigureWebSocket opens a new socket.
+        wsClient = Nothing
 
     End Sub
     Public Async Sub OnConnected(ByVal sender As Object, ByVal e As EventArgs)

@@ -29,6 +29,7 @@ Public Class CloudTests
     Public Sub GetChannelsFillsTheChannelBoxFromTheRelaySortedByName()
         Publish(SignIn("ChannelOrg", "Zulu"), Scoreboard)
         Publish(SignIn("ChannelOrg", "Alpha"), Scoreboard)
+        Publish(SignIn("SecondOrg", "Bravo"), Scoreboard)
 
         Using dialog As New diaChooseConnection("channelorg")
             dialog.Show()
@@ -37,6 +38,13 @@ Public Class CloudTests
 
             Assert.That(Pump.Until(Function() dialog.cbxChannels.Items.Count > 0))
             Assert.That(dialog.cbxChannels.Items.Cast(Of String)(), [Is].EqualTo({"Alpha", "Zulu"}))
+
+            ' The socket closes once the list is in, and a later request opens a new one.
+            dialog.txtOrg1.Text = "SecondOrg"
+            Assert.That(Pump.Until(Function()
+                                       dialog.btnGetChannels.PerformClick()
+                                       Return Pump.Until(Function() dialog.cbxChannels.Items.Contains("Bravo"), 0.2)
+                                   End Function))
         End Using
     End Sub
 
