@@ -63,9 +63,11 @@ Public Class frmConnection
             End If
 
             Dim aDia As New diaChooseConnection(OrgToShow)
-            aDia.ShowDialog(Me)
-            ' The dialog result is not checked, so these values are used however the dialog was
-            ' closed.
+            ' A cancelled dialog starts no connection and leaves the stored organisation as it was.
+            If aDia.ShowDialog(Me) <> DialogResult.OK Then
+                aDia.Close()
+                Exit Sub
+            End If
             myZalneVex.RTD1_UseUDP = aDia.Connection1_UDPSelected
             myZalneVex.RTD1_WS_ORG = aDia.Connection1_Organisation
             myZalneVex.RTD1_WS_CHANNEL = aDia.Connection1_ChannelName
