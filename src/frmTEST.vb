@@ -37,6 +37,10 @@ Public Class frmTEST
             Me.myUDPListener_1.StopListening()
         End If
 
+        If (Me.wsClient_1 IsNot Nothing) Then
+            Call Me.wsClient_1.CloseAsync()
+        End If
+
     End Sub
 
     Private Sub myUDPListener_DataReceived(sender As Object, message As String, remoteEndPoint As System.Net.IPEndPoint) Handles myUDPListener_1.DataReceived

@@ -9,6 +9,11 @@ Partial Class ucBrightSign
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            ' The pause timer and the UDP sender it opens are released with the control.
+            If disposing Then
+                tmrPause.Dispose()
+                If UDPSend1 IsNot Nothing Then UDPSend1.CloseBroadcast()
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try
