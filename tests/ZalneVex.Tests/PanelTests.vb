@@ -128,7 +128,7 @@ Public Class PanelTests
                 panel.PassData(Collection("Scoreboard", "Home", "4 & 5", "Away", "1", "Period", "1"))
 
                 Assert.That(Pump.Until(Function() request.IsCompleted))
-                Assert.That(request.Result.Request.RawUrl, [Is].EqualTo(Url.Substring(21)))
+                Assert.That(request.Result.Request.RawUrl, [Is].EqualTo(Url.Replace("http://127.0.0.1:8088", "")))
                 request.Result.Response.Close()
                 Assert.That(panel.lstOutput.Items.Cast(Of String)(), [Is].EqualTo({Url}))
 
