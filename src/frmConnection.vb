@@ -10,7 +10,7 @@ Public Class frmConnection
     Private control As ICustomControl       ' used for platform specific user controls. 
 
     ' Control the layout of the Data comming from the consumer. 
-    Private Sub frmDataLink_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmConnection_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Dim ShouldConnect As Boolean = False
 
@@ -84,7 +84,7 @@ Public Class frmConnection
         End If
     End Sub
 
-    Private Sub frmDataLink_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmConnection_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         myZalneVex.CloseConnection()
     End Sub
 

@@ -38,14 +38,14 @@ Partial Class frmTEST
         Me.lblMessage.TabIndex = 0
         Me.lblMessage.Text = "##:##.##"
         '
-        'frmMain
+        'frmTEST
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Black
         Me.ClientSize = New System.Drawing.Size(1560, 539)
         Me.Controls.Add(Me.lblMessage)
-        Me.Name = "frmMain"
+        Me.Name = "frmTEST"
         Me.Text = "Form1"
         Me.ResumeLayout(False)
 

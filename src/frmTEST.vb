@@ -11,7 +11,7 @@ Public Class frmTEST
 
     Private clsAuth_1 As New clsAuth
 
-    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmTEST_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         clsAuth_1.org = "SAMPLEORG"
         clsAuth_1.channel = "macDEV-WIN10.LaunchPadRTD1"
@@ -31,7 +31,7 @@ Public Class frmTEST
     End Sub
 
 
-    Private Sub frmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmTEST_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         If (Me.myUDPListener_1 IsNot Nothing) Then
             Me.myUDPListener_1.StopListening()
