@@ -23,8 +23,8 @@ Partial Class ucNewtekDataLink
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.pbxLogo = New System.Windows.Forms.PictureBox()
-        Me.lblOBS_Status = New System.Windows.Forms.Label()
-        Me.lblOBS_Path = New System.Windows.Forms.Label()
+        Me.lblStatus = New System.Windows.Forms.Label()
+        Me.lblPath = New System.Windows.Forms.Label()
         Me.lblDstFolderDesc = New System.Windows.Forms.Label()
         Me.FolderBrowserDialog1 = New System.Windows.Forms.FolderBrowserDialog()
         Me.btnSelectFolder = New System.Windows.Forms.Button()
@@ -42,26 +42,26 @@ Partial Class ucNewtekDataLink
         Me.pbxLogo.TabIndex = 3
         Me.pbxLogo.TabStop = False
         '
-        'lblOBS_Status
+        'lblStatus
         '
-        Me.lblOBS_Status.BackColor = System.Drawing.Color.Black
-        Me.lblOBS_Status.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.lblOBS_Status.Location = New System.Drawing.Point(1, 123)
-        Me.lblOBS_Status.Name = "lblOBS_Status"
-        Me.lblOBS_Status.Size = New System.Drawing.Size(396, 118)
-        Me.lblOBS_Status.TabIndex = 5
-        Me.lblOBS_Status.Text = "..."
+        Me.lblStatus.BackColor = System.Drawing.Color.Black
+        Me.lblStatus.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.lblStatus.Location = New System.Drawing.Point(1, 123)
+        Me.lblStatus.Name = "lblStatus"
+        Me.lblStatus.Size = New System.Drawing.Size(396, 118)
+        Me.lblStatus.TabIndex = 5
+        Me.lblStatus.Text = "..."
         '
-        'lblOBS_Path
+        'lblPath
         '
-        Me.lblOBS_Path.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.lblOBS_Path.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lblOBS_Path.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
-        Me.lblOBS_Path.Location = New System.Drawing.Point(1, 86)
-        Me.lblOBS_Path.Name = "lblOBS_Path"
-        Me.lblOBS_Path.Size = New System.Drawing.Size(361, 25)
-        Me.lblOBS_Path.TabIndex = 4
-        Me.lblOBS_Path.Text = "..."
+        Me.lblPath.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.lblPath.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblPath.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.lblPath.Location = New System.Drawing.Point(1, 86)
+        Me.lblPath.Name = "lblPath"
+        Me.lblPath.Size = New System.Drawing.Size(361, 25)
+        Me.lblPath.TabIndex = 4
+        Me.lblPath.Text = "..."
         '
         'lblDstFolderDesc
         '
@@ -89,8 +89,8 @@ Partial Class ucNewtekDataLink
         Me.BackColor = System.Drawing.Color.Black
         Me.Controls.Add(Me.btnSelectFolder)
         Me.Controls.Add(Me.lblDstFolderDesc)
-        Me.Controls.Add(Me.lblOBS_Status)
-        Me.Controls.Add(Me.lblOBS_Path)
+        Me.Controls.Add(Me.lblStatus)
+        Me.Controls.Add(Me.lblPath)
         Me.Controls.Add(Me.pbxLogo)
         Me.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "ucNewtekDataLink"
@@ -100,8 +100,8 @@ Partial Class ucNewtekDataLink
 
     End Sub
     Friend WithEvents pbxLogo As System.Windows.Forms.PictureBox
-    Friend WithEvents lblOBS_Status As System.Windows.Forms.Label
-    Friend WithEvents lblOBS_Path As System.Windows.Forms.Label
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents lblPath As System.Windows.Forms.Label
     Friend WithEvents lblDstFolderDesc As System.Windows.Forms.Label
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents btnSelectFolder As System.Windows.Forms.Button

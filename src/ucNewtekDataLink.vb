@@ -34,7 +34,7 @@ Public Class ucNewtekDataLink
     End Sub
 
     Public Sub PassData(Publish As clsPublishCollection) Implements ICustomControl.PassData
-        WriteOBSFiles(Publish)
+        WriteExportFile(Publish)
     End Sub
 
     Private Sub btnSelectFolder_Click(sender As Object, e As EventArgs) Handles btnSelectFolder.Click
@@ -59,15 +59,15 @@ Public Class ucNewtekDataLink
         End If
     End Sub
 
-    Private Sub WriteOBSFiles(Publish As clsPublishCollection)
+    Private Sub WriteExportFile(Publish As clsPublishCollection)
 
         ' With no folder chosen nothing is written.
         If String.IsNullOrEmpty(sExportFolderPath) Then Exit Sub
 
         If Not Publish Is Nothing AndAlso Not Publish.Nodes Is Nothing AndAlso Publish.Nodes.Count > 0 Then
 
-            Dim OBSFilePath As String = System.IO.Path.Combine(sExportFolderPath, "IrisExport.txt")
-            SetPathLabel("Files written to " & OBSFilePath)
+            Dim ExportFilePath As String = System.IO.Path.Combine(sExportFolderPath, sExportFileName)
+            SetPathLabel("Files written to " & ExportFilePath)
 
             ' A call whose DllDesc differs from the stored one only becomes the baseline; nothing
             ' is written until the next call.
@@ -96,7 +96,7 @@ Public Class ucNewtekDataLink
                 If WriteData Then
 
                     Try
-                        System.IO.File.WriteAllText(OBSFilePath, FileData)
+                        System.IO.File.WriteAllText(ExportFilePath, FileData)
                     Catch ex As Exception
                         ' The baseline stays, so the next call writes the file again.
                         SetStatusLabel(ex.Message)
@@ -121,21 +121,21 @@ Public Class ucNewtekDataLink
 
     Private Delegate Sub SetPathLabel_Delegate(ByVal sText As String)
     Private Sub SetPathLabel(ByVal sText As String)
-        If Me.lblOBS_Path.InvokeRequired Then
+        If Me.lblPath.InvokeRequired Then
             Dim d As New SetPathLabel_Delegate(AddressOf SetPathLabel)
-            Me.lblOBS_Path.Invoke(d, New Object() {sText})
+            Me.lblPath.Invoke(d, New Object() {sText})
         Else
-            Me.lblOBS_Path.Text = sText
+            Me.lblPath.Text = sText
         End If
     End Sub
 
     Private Delegate Sub SetStatusLabel_Delegate(ByVal sText As String)
     Private Sub SetStatusLabel(ByVal sText As String)
-        If Me.lblOBS_Status.InvokeRequired Then
+        If Me.lblStatus.InvokeRequired Then
             Dim d As New SetStatusLabel_Delegate(AddressOf SetStatusLabel)
-            Me.lblOBS_Status.Invoke(d, New Object() {sText})
+            Me.lblStatus.Invoke(d, New Object() {sText})
         Else
-            Me.lblOBS_Status.Text = sText
+            Me.lblStatus.Text = sText
         End If
     End Sub
 End Class

@@ -162,7 +162,7 @@ Public Class PanelTests
                 IO.File.Delete(file)
                 IO.Directory.CreateDirectory(file)
                 panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "2"))
-                Assert.That(panel.lblOBS_Status.Text, Does.Not.StartWith("Updated"))
+                Assert.That(panel.lblStatus.Text, Does.Not.StartWith("Updated"))
                 IO.Directory.Delete(file)
                 panel.PassData(Collection("Scoreboard", "Home", "4", "Away", "1", "Period", "2"))
                 Assert.That(IO.File.ReadAllText(file), [Is].EqualTo("Home=4" & vbCrLf & "Away=1" & vbCrLf & "Period=2" & vbCrLf))
