@@ -30,7 +30,7 @@ Partial Class ucBrightSign
         Me.gbxBrightSign = New System.Windows.Forms.GroupBox()
         Me.btnStart = New System.Windows.Forms.Button()
         Me.lblUDP = New System.Windows.Forms.Label()
-        Me.txtDLIP = New System.Windows.Forms.TextBox()
+        Me.txtIPAddress = New System.Windows.Forms.TextBox()
         Me.lblIPAddress = New System.Windows.Forms.Label()
         Me.txtUDPPort = New System.Windows.Forms.TextBox()
         Me.gbxOutput = New System.Windows.Forms.GroupBox()
@@ -45,7 +45,7 @@ Partial Class ucBrightSign
         '
         Me.gbxBrightSign.Controls.Add(Me.btnStart)
         Me.gbxBrightSign.Controls.Add(Me.lblUDP)
-        Me.gbxBrightSign.Controls.Add(Me.txtDLIP)
+        Me.gbxBrightSign.Controls.Add(Me.txtIPAddress)
         Me.gbxBrightSign.Controls.Add(Me.lblIPAddress)
         Me.gbxBrightSign.Controls.Add(Me.txtUDPPort)
         Me.gbxBrightSign.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
@@ -75,12 +75,12 @@ Partial Class ucBrightSign
         Me.lblUDP.TabIndex = 11
         Me.lblUDP.Text = "UDP Port"
         '
-        'txtDLIP
+        'txtIPAddress
         '
-        Me.txtDLIP.Location = New System.Drawing.Point(6, 20)
-        Me.txtDLIP.Name = "txtDLIP"
-        Me.txtDLIP.Size = New System.Drawing.Size(133, 20)
-        Me.txtDLIP.TabIndex = 8
+        Me.txtIPAddress.Location = New System.Drawing.Point(6, 20)
+        Me.txtIPAddress.Name = "txtIPAddress"
+        Me.txtIPAddress.Size = New System.Drawing.Size(133, 20)
+        Me.txtIPAddress.TabIndex = 8
         '
         'lblIPAddress
         '
@@ -151,7 +151,7 @@ Partial Class ucBrightSign
     Friend WithEvents gbxBrightSign As System.Windows.Forms.GroupBox
     Friend WithEvents btnStart As System.Windows.Forms.Button
     Friend WithEvents lblUDP As System.Windows.Forms.Label
-    Friend WithEvents txtDLIP As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPAddress As System.Windows.Forms.TextBox
     Friend WithEvents lblIPAddress As System.Windows.Forms.Label
     Friend WithEvents txtUDPPort As System.Windows.Forms.TextBox
     Friend WithEvents gbxOutput As System.Windows.Forms.GroupBox

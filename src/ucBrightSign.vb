@@ -29,7 +29,7 @@ Public Class ucBrightSign : Implements ICustomControl
 
         If My.Settings Is Nothing = False Then
             If String.IsNullOrEmpty(My.Settings.BrightSignIP) = False Then
-                txtDLIP.Text = My.Settings.BrightSignIP
+                txtIPAddress.Text = My.Settings.BrightSignIP
                 dstIP = My.Settings.BrightSignIP
             End If
             If String.IsNullOrEmpty(My.Settings.BrightSignPort) = False Then
@@ -122,7 +122,7 @@ Public Class ucBrightSign : Implements ICustomControl
             dstPort = 5000
         End Try
         Try
-            dstIP = txtDLIP.Text
+            dstIP = txtIPAddress.Text
         Catch ex As Exception
             dstIP = String.Empty
         End Try
@@ -145,7 +145,7 @@ Public Class ucBrightSign : Implements ICustomControl
             dstPort = 5000
         End Try
         Try
-            dstIP = txtDLIP.Text
+            dstIP = txtIPAddress.Text
         Catch ex As Exception
             dstIP = String.Empty
         End Try

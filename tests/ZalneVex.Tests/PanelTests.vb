@@ -106,7 +106,7 @@ Public Class PanelTests
             host.Controls.Add(brightSign)
             host.Show()
             Save(dataLinq.txtDLIP, dataLinq.txtUDPPort, dataLinq.btnStart, dataLinq.lblOutput)
-            Save(brightSign.txtDLIP, brightSign.txtUDPPort, brightSign.btnStart, brightSign.lblOutput)
+            Save(brightSign.txtIPAddress, brightSign.txtUDPPort, brightSign.btnStart, brightSign.lblOutput)
         End Using
         Assert.That({Settings.DataLinqIP, Settings.DataLinqPort, Settings.BrightSignIP, Settings.BrightSignPort}, [Is].EqualTo({"127.0.0.2", "7795", "127.0.0.2", "5000"}))
         Settings.DataLinqIP = "127.0.0.1"
