@@ -65,7 +65,6 @@ Public Class clsUDPHelper
             End If
         Catch ex As Exception
             sReturnJSON = ""
-            Dim sError As String = ex.Message
         End Try
 
         Return bRetVal
@@ -91,8 +90,7 @@ Public Class clsUDPHelper
             oJSONsetting.NullValueHandling = Newtonsoft.Json.NullValueHandling.Ignore
 
 
-            Dim Obj_Type = obj.GetType
-            obj = Newtonsoft.Json.JsonConvert.DeserializeObject(sJSON, Obj_Type, oJSONsetting)
+            obj = Newtonsoft.Json.JsonConvert.DeserializeObject(sJSON, obj.GetType, oJSONsetting)
             If obj IsNot Nothing Then
                 bRetVal = True
             Else
@@ -101,7 +99,6 @@ Public Class clsUDPHelper
 
         Catch ex As Exception
             bRetVal = False
-            Dim sError As String = ex.Message
         End Try
 
         Return bRetVal

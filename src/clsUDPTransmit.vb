@@ -46,7 +46,7 @@ Public Class clsUDPTransmit
                 Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(message)
                 Dim endPoint As New IPEndPoint(IPAddress.Parse(BroadcastAddress), Port)
                 ' Does not update sLastMessage, so it never affects SendAsync's repeat check.
-                Dim ReturnObj = udpClient.Send(sendBytes, sendBytes.Length, endPoint)
+                udpClient.Send(sendBytes, sendBytes.Length, endPoint)
                 Console.WriteLine($"Sent: {message}")
             Else
                 Console.WriteLine("Broadcast connection is not open.")

@@ -44,12 +44,6 @@ Public Class clsWebSocketHelper
                 sReturn = String.Empty
             End If
         Catch ex As Exception
-            Dim sTemp As String = String.Empty
-            If ex IsNot Nothing Then
-                If ex.Message IsNot Nothing Then
-                    sTemp = ex.Message
-                End If
-            End If
             sReturn = String.Empty
         End Try
         Return sReturn
@@ -133,7 +127,6 @@ Public Class clsWebSocketHelper
             End If
         Catch ex As Exception
             sReturnJSON = ""
-            Dim sMsg As String = ex.Message
         End Try
         Return bReturn
     End Function
@@ -160,7 +153,6 @@ Public Class clsWebSocketHelper
 
         Catch ex As Exception
             bReturn = False
-            Dim sMsg As String = ex.Message
         End Try
         Return bReturn
     End Function

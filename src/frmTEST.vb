@@ -104,9 +104,6 @@ Public Class frmTEST
                 End If
 
             Catch ex As Exception
-                If (ex IsNot Nothing) Then
-                    Dim sError As String = ex.Message
-                End If
                 sReturnJSON = String.Empty
             End Try
             Return sReturnJSON
@@ -158,7 +155,6 @@ Public Class frmTEST
             End If
         Catch ex As Exception
             sReturnJSON = ""
-            Dim sError As String = ex.Message
         End Try
 
         Return Success
@@ -197,7 +193,6 @@ Public Class frmTEST
 
         Catch ex As Exception
             Success = False
-            Dim sError As String = ex.Message
         End Try
 
         Return Success

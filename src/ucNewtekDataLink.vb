@@ -72,8 +72,6 @@ Public Class ucNewtekDataLink
             ' A call whose DllDesc differs from the stored one only becomes the baseline; nothing
             ' is written until the next call.
             If Not lastPublish Is Nothing AndAlso Not Publish.DllDesc = lastPublish.DllDesc Then
-                'If we are loading from a different file, reset the last parameter to force initial write
-                lastPublish = New clsPublishCollection
                 lastPublish = Publish
                 Exit Sub
             End If

@@ -27,8 +27,6 @@ Public Class ucOBS
 
             ' A new DllDesc only sets the baseline, so the first call for a source writes nothing.
             If Not lastPublish Is Nothing AndAlso Not Publish.DllDesc = lastPublish.DllDesc Then
-                'If we are loading from a different file, reset the last parameter to force initial write
-                lastPublish = New clsPublishCollection
                 lastPublish = Publish
                 Exit Sub
             End If

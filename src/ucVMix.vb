@@ -30,10 +30,8 @@ Public Class ucVMix
             ' A batch from a different source becomes the new baseline without sending anything,
             ' so its values are only compared from the next batch on.
             If Not lastPublish Is Nothing AndAlso Publish.DllDesc <> lastPublish.DllDesc Then
-                lastPublish = New clsPublishCollection
                 lastPublish = Publish
             ElseIf lastPublish.Nodes.Count = Publish.Nodes.Count Then
-                Dim sValue As String = ""
                 Dim iCount As Integer = 0
                 Dim bChanged As Boolean = False
                 ' This pass only decides whether anything changed and counts the changes.
