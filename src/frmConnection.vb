@@ -29,7 +29,7 @@ Public Class frmConnection
                             ' Set up the user control for DataLinq
                             control = New ucDataLinq()                          ' add the UC - see interface
                             Me.Text = "ZalneVex for Ross DataLinq"             ' set the caption for the form
-                            pnlUserControl.Controls.Add(CType(control, System.Windows.Forms.Control))       ' we need to cast to a control first
+                            pnlUserControl.Controls.Add(control)
                             ShouldConnect = True                                ' do we need to make a connection
                         Case "obs"
                             ' Set up the user control for OBS Studio
@@ -160,8 +160,8 @@ Public Class frmConnection
         Else
             For r = 0 To (PublishCol.Nodes.Count - 1)
                 Dim row(3) As Object
-                row(0) = New String(PublishCol.Nodes(r).VBLDesc.ToString)
-                row(1) = New String(PublishCol.Nodes(r).VBLValue.ToString)
+                row(0) = PublishCol.Nodes(r).VBLDesc
+                row(1) = PublishCol.Nodes(r).VBLValue
                 dgvVariables.Rows.Add(row)
             Next r
         End If
@@ -177,8 +177,8 @@ Public Class frmConnection
         Else
             For r = 0 To (PublishCol.Nodes.Count - 1)
                 ' A node past the last row gets its own row before its value is written.
-                If r >= dgvVariables.Rows.Count Then dgvVariables.Rows.Add(PublishCol.Nodes(r).VBLDesc.ToString, String.Empty)
-                UpdateCellText(r, 1, PublishCol.Nodes(r).VBLValue.ToString())
+                If r >= dgvVariables.Rows.Count Then dgvVariables.Rows.Add(PublishCol.Nodes(r).VBLDesc, String.Empty)
+                UpdateCellText(r, 1, PublishCol.Nodes(r).VBLValue)
             Next r
         End If
     End Sub

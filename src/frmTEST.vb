@@ -139,7 +139,7 @@ Public Class frmTEST
         Console.WriteLine("Error #1: " & ex.Message)
     End Sub
 
-    Public Function JSON_SerializeObject(obj As [Object], ByRef sReturnJSON As String) As Boolean
+    Public Function JSON_SerializeObject(obj As Object, ByRef sReturnJSON As String) As Boolean
 
         sReturnJSON = ""
 

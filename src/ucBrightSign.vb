@@ -149,7 +149,7 @@ Public Class ucBrightSign : Implements ICustomControl
         Catch ex As Exception
             dstIP = String.Empty
         End Try
-        My.Settings.BrightSignIP = dstIP.ToString
+        My.Settings.BrightSignIP = dstIP
         My.Settings.BrightSignPort = dstPort.ToString
         My.Settings.Save()
     End Sub

@@ -127,7 +127,7 @@ Public Class ucDataLinq
         End Try
 
         ' An invalid port is stored as 7795, not as the typed text.
-        My.Settings.DataLinqIP = dstIP.ToString
+        My.Settings.DataLinqIP = dstIP
         My.Settings.DataLinqPort = dstPort.ToString
 
         My.Settings.Save()
