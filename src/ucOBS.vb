@@ -18,11 +18,11 @@ Public Class ucOBS
 
         If Not Publish Is Nothing AndAlso Not Publish.Nodes Is Nothing AndAlso Publish.Nodes.Count > 0 Then
 
-            Dim OBSFilePath As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ZalneVex")
-            SetPathLabel("Files written to " & OBSFilePath)
+            Dim OBSFolderPath As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "ZalneVex")
+            SetPathLabel("Files written to " & OBSFolderPath)
 
-            If Not System.IO.Directory.Exists(OBSFilePath) Then
-                System.IO.Directory.CreateDirectory(OBSFilePath)
+            If Not System.IO.Directory.Exists(OBSFolderPath) Then
+                System.IO.Directory.CreateDirectory(OBSFolderPath)
             End If
 
             ' A new DllDesc only sets the baseline, so the first call for a source writes nothing.
@@ -43,7 +43,7 @@ Public Class ucOBS
                         If Not Publish.Nodes(i).VBLValue = lastPublish.Nodes(i).VBLValue Then
                             ' The file name comes from the stored node, and only changed values
                             ' are rewritten, for example "HomeScore.txt" holding "3".
-                            Dim OBSFile As String = System.IO.Path.Combine(OBSFilePath, lastPublish.Nodes(i).VBLDesc & ".txt")
+                            Dim OBSFile As String = System.IO.Path.Combine(OBSFolderPath, lastPublish.Nodes(i).VBLDesc & ".txt")
                             Try
                                 System.IO.File.WriteAllText(OBSFile, Publish.Nodes(i).VBLValue.Trim())
                                 FilesUpdated += 1
