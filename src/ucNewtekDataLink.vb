@@ -107,11 +107,9 @@ Public Class ucNewtekDataLink
                 ' 14:05:09.250.
                 Dim FormatedTime As String = String.Format("{0:hh\:mm\:ss\.fff}", Now.TimeOfDay)
                 SetStatusLabel("Updated  Files at " & FormatedTime)
-                lastPublish = Publish
 
-            Else
-                lastPublish = Publish
             End If
+            lastPublish = Publish
 
         End If
 

@@ -33,20 +33,18 @@ Public Class ucVMix
                 lastPublish = Publish
             ElseIf lastPublish.Nodes.Count = Publish.Nodes.Count Then
                 Dim iCount As Integer = 0
-                Dim bChanged As Boolean = False
-                ' This pass only decides whether anything changed and counts the changes.
+                ' This pass only counts the changes.
                 ' SendMultipleRequests compares every node again.
                 For i As Integer = 0 To Publish.Nodes.Count - 1
                     If lastPublish.Nodes.Count > i Then
                         If Publish.Nodes(i).VBLValue <> lastPublish.Nodes(i).VBLValue Then
-                            bChanged = True
                             iCount += 1
                         End If
                     End If
                 Next
                 ' SendMultipleRequests is not awaited, so the label is set before its requests
                 ' finish, and the baseline moves only after they all complete.
-                If bChanged Then
+                If iCount > 0 Then
                     'Call to send multiple requests
                     Call SendMultipleRequests(Publish)
                 End If
